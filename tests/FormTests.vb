@@ -40,12 +40,11 @@ Public Class FormTests
 
     <Fact>
     Public Sub PickInputCopiesItAndCancelKeepsIt()
-        Dim first = MakeWav("first.wav", 1)
+        Dim first = MakeWav("first.wav")
         Pick(first)
         Assert.Equal(first, Form.Controls("InputFile").Text)
         Assert.Equal(File.ReadAllBytes(first), File.ReadAllBytes("1.wav"))
 
-        MakeWav("second.wav", 2)
         Click("InputFile", Sub(d) Find(Of Button)(d, Function(b) b.Text = "Cancel").PerformClick())
         Assert.Equal(first, Form.Controls("InputFile").Text)
         Assert.Equal(File.ReadAllBytes(first), File.ReadAllBytes("1.wav"))
@@ -53,7 +52,7 @@ Public Class FormTests
 
     <Fact>
     Public Sub PlayInputSendsItsSamplesToTheSoundDevice()
-        Dim input = MakeWav("tone.wav", 1)
+        Dim input = MakeWav("tone.wav")
         Pick(input)
         Click("Button2")
         Dim played = WaitPlayed(input)
@@ -72,14 +71,73 @@ Public Class FormTests
     End Sub
 
     <Fact>
+    Public Sub ExecutionWritesTheOutputThroughDrc()
+        Dim input = MakeWav("room.wav")
+        Dim output = Execute(input)
+        Assert.Equal("room_DR.wav", Form.Controls("OutputFile").Text)
+        Assert.NotEqual(Samples(input), Samples(output))
+    End Sub
+
+    <Fact>
+    Public Sub PlayOutputSendsTheOutputsSamplesToTheSoundDevice()
+        Dim input = MakeWav("room.wav")
+        Dim output = Execute(input)
+        Click("Button5")
+        Dim played = WaitPlayed(output)
+        Assert.Equal(Samples(output).Take(played.Length), played)
+        Assert.NotEqual(Samples(input).Take(played.Length), played)
+        Click("Button4")
+    End Sub
+
+    <Fact>
+    Public Sub DisplayCopiesTheOutputAndStartsDispWav()
+        Dim output = Execute(MakeWav("room.wav"))
+        Click("Button6")
+        Assert.Equal(File.ReadAllBytes(output), File.ReadAllBytes("2.wav"))
+        Threading.Thread.Sleep(3000)
+        Dim viewers = Process.GetProcesses().Where(Function(p) Command(p).Contains("Stubs.exe" & vbNullChar & "DispWav")).ToList()
+        viewers.ForEach(Sub(p) p.Kill())
+        Assert.Single(viewers)
+    End Sub
+
+    <Fact>
+    Public Sub BeforeExecutionOutputJobsShowTheirMessagesAndWriteNothing()
+        Pick(MakeWav("room.wav"))
+        Dialogs.Clear()
+        Click("Button5")
+        Click("Button6")
+        Assert.Equal(2, Dialogs.Count)
+        Assert.All(Dialogs, Sub(d) Assert.Contains("MessageBox", d))
+        Assert.False(File.Exists("2.wav"))
+        Assert.False(File.Exists("played.raw"))
+    End Sub
+
+    <Fact>
     Public Sub ClosingRemovesTheWorkingFiles()
-        Dim input = MakeWav("tone.wav", 1)
-        Pick(input)
+        Dim input = MakeWav("room.wav")
+        Execute(input)
         File.WriteAllText("2.wav", "")
         File.WriteAllText("Log.txt", "")
         Form.Close()
         Assert.Equal({input}, Directory.GetFiles(Work))
     End Sub
+
+    ''' <summary>Picks the input, clicks EXECUTION and waits until drc has written the whole output.</summary>
+    Private Function Execute(input As String) As String
+        Pick(input)
+        Click("Button1")
+        Dim output = Path.Combine(Work, Path.GetFileNameWithoutExtension(input) & "_DR.wav")
+        WaitFor(Function() File.Exists(output) AndAlso New FileInfo(output).Length = New FileInfo(input).Length)
+        Return output
+    End Function
+
+    Private Shared Function Command(program As Process) As String
+        Try
+            Return File.ReadAllText("/proc/" & program.Id & "/cmdline")
+        Catch ex As IOException
+            Return ""
+        End Try
+    End Function
 
     ''' <summary>Picks a file through the Input File box's dialog.</summary>
     Private Sub Pick(file As String)
@@ -139,7 +197,7 @@ Public Class FormTests
     ''' Writes two seconds of a mono 16-bit PCM WAV at 16 kHz: tone bursts with decaying tails, as
     ''' in a room; returns its full path.
     ''' </summary>
-    Private Shared Function MakeWav(name As String, seed As Integer) As String
+    Private Shared Function MakeWav(name As String) As String
         Const Rate = 16000, Count = 2 * Rate
         Using w As New BinaryWriter(File.Create(name))
             w.Write(Text.Encoding.ASCII.GetBytes("RIFF")) : w.Write(36 + Count * 2) : w.Write(Text.Encoding.ASCII.GetBytes("WAVEfmt "))
@@ -147,7 +205,7 @@ Public Class FormTests
             w.Write(Text.Encoding.ASCII.GetBytes("data")) : w.Write(Count * 2)
             For i = 0 To Count - 1
                 Dim burst = i Mod (Rate \ 4)
-                w.Write(CShort(10000 * Math.Sin(i * seed / 5.0) * If(burst < Rate \ 10, 1, Math.Exp(-(burst - Rate \ 10) / 800.0))))
+                w.Write(CShort(10000 * Math.Sin(i / 5.0) * If(burst < Rate \ 10, 1, Math.Exp(-(burst - Rate \ 10) / 800.0))))
             Next
         End Using
         Return Path.GetFullPath(name)
