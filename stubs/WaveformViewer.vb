@@ -34,7 +34,7 @@ Class WaveformViewer
             For x = 0 To width - 1
                 Dim first = CInt(CLng(x) * wave.Frames \ width), last = Math.Max(first, CInt(CLng(x + 1) * wave.Frames \ width) - 1)
                 Dim low = 0, high = 0
-                For i = first To Math.Min(last, wave.Frames - 1)
+                For i = first To last
                     For channel = 0 To wave.Channels - 1
                         low = Math.Min(low, wave.Sample(i, channel))
                         high = Math.Max(high, wave.Sample(i, channel))
