@@ -36,8 +36,9 @@ Class WaveformViewer
                 Dim low = 0, high = 0
                 For i = first To last
                     For channel = 0 To wave.Channels - 1
-                        low = Math.Min(low, wave.Sample(i, channel))
-                        high = Math.Max(high, wave.Sample(i, channel))
+                        Dim value = wave.Sample(i, channel)
+                        low = Math.Min(low, value)
+                        high = Math.Max(high, value)
                     Next
                 Next
                 e.Graphics.DrawLine(Pens.RoyalBlue, x, middle - high * height \ 65536, x, middle - low * height \ 65536)

@@ -175,7 +175,8 @@ Public Class FormTests
 
     ''' <summary>Waits until the sound stand-in has written at least half of the WAV's samples.</summary>
     Private Shared Function WaitPlayed(wav As String) As Byte()
-        WaitFor(Function() File.Exists("played.raw") AndAlso New FileInfo("played.raw").Length >= Samples(wav).Length \ 2)
+        Dim half = Samples(wav).Length \ 2
+        WaitFor(Function() File.Exists("played.raw") AndAlso New FileInfo("played.raw").Length >= half)
         Return File.ReadAllBytes("played.raw")
     End Function
 
