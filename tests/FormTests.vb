@@ -13,6 +13,8 @@ Public Class FormTests
     Shared Sub New()
         Environment.SetEnvironmentVariable("PATH", Path.Combine(Repo, "stubs") & ":" & Environment.GetEnvironmentVariable("PATH"))
         Environment.SetEnvironmentVariable("ALSA_CONFIG_PATH", "/usr/share/alsa/alsa.conf:" & Path.Combine(Repo, "stubs", "asound.conf"))
+        ' Mono's file dialog opens on the desktop folder and stops on a message where it is missing.
+        Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.DesktopDirectory))
     End Sub
 
     Public Sub New()
