@@ -12,6 +12,9 @@ Public Class Form1
             MessageBox.Show("Please select input file before execution.")
             Exit Sub
         Else
+            ' The box may have been typed in, so the copy and the name are taken from it.
+            IO.File.Copy(InputFile.Text, "1.wav", True)
+            InFileName = System.IO.Path.GetFileNameWithoutExtension(InputFile.Text)
             ' The previous output is removed before a rerun. On the first run OutFile is Nothing,
             ' and File.Exists returns False.
             If IO.File.Exists(OutFile) Then
