@@ -25,11 +25,10 @@ Public Class Form1
             ' "voice_DR.wav".
             OutFile = InFileName + "_DR.wav"
             OutputFile.AppendText(OutFile)
-            Dim rtn As Long
             ' Shell returns once the processor starts and does not wait for it to finish, so the
             ' output file may not exist yet when this handler ends. The output path is quoted so a
             ' name with spaces stays one argument.
-            rtn = Shell("drc 1.wav """ + OutFile + """", AppWinStyle.NormalFocus)
+            Shell("drc 1.wav """ + OutFile + """", AppWinStyle.NormalFocus)
             Console.WriteLine("drc 1.wav " + OutFile)
         End If
     End Sub
@@ -93,8 +92,7 @@ Public Class Form1
                 Exit Sub
             Else
                 IO.File.Copy(OutFile, "2.wav", True)
-                Dim rtn As Long
-                rtn = Shell("DispWav", AppWinStyle.NormalFocus)
+                Shell("DispWav", AppWinStyle.NormalFocus)
                 Console.WriteLine("DispWav")
             End If
         End If
